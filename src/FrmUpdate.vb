@@ -46,6 +46,7 @@ Public Class FrmUpdate
         End If
         If args.Length < 2 Then Exit Sub
         If args(1).ToLower = "1" Then BeginUpdate()
+        If Not Me.TopLevel Then Me.CreateHandle()
         If args.Length < 3 Then Exit Sub
         OpenArgs = args(2)
     End Sub
