@@ -99,6 +99,12 @@ Public Class UpdateRunTests
         Return files
     End Function
 
+    ''' <summary>A server with MainApp.dat 1.1, newer than the sample's 1.0, and a new plugins/Plugin.txt.</summary>
+    Private Function NewerComponents() As Dictionary(Of String, String)
+        Return Served("UpdateList.xml", ListXml("MainApp.dat=1.1", "plugins/Plugin.txt=1.0"),
+                      "MainApp.dat", "MainApp 1.1", "plugins/Plugin.txt", "plugin")
+    End Function
+
     Private Sub AssertNewerComponentsInstalled()
         Assert.Equal("MainApp 1.1", File.ReadAllText(Path.Combine(app, "MainApp.dat")))
         Assert.Equal("plugin", File.ReadAllText(Path.Combine(app, "plugins", "Plugin.txt")))
@@ -109,15 +115,13 @@ Public Class UpdateRunTests
 
     <Fact>
     Public Sub OutdatedAndNewComponentsAreInstalledAndMainAppStarts()
-        RunUpdate("x 1 hello", Served("UpdateList.xml", ListXml("MainApp.dat=1.1", "plugins/Plugin.txt=1.0"),
-                                      "MainApp.dat", "MainApp 1.1", "plugins/Plugin.txt", "plugin"))
+        RunUpdate("x 1 hello", NewerComponents())
         AssertNewerComponentsInstalled()
     End Sub
 
     <Fact>
     Public Sub SilentRunInstallsTheComponentsAndStartsMainApp()
-        RunUpdate("0 1 hello", Served("UpdateList.xml", ListXml("MainApp.dat=1.1", "plugins/Plugin.txt=1.0"),
-                                      "MainApp.dat", "MainApp 1.1", "plugins/Plugin.txt", "plugin"))
+        RunUpdate("0 1 hello", NewerComponents())
         AssertNewerComponentsInstalled()
     End Sub
 
