@@ -133,6 +133,7 @@ Public Class FrmUpdate
                     Exit Sub
                 End If
 
+                If CDbl(Str3) <= 0 Then Exit Sub
                 Lv_List.Items(Str1).SubItems(3).Text = Mid(CDbl(Str2) / CDbl(Str3) * 100, 1, 5) & "%"
                 Me.ProgressBar1.Value = (CDbl(Str2) / CDbl(Str3) * 100)
             End If
@@ -214,25 +215,27 @@ Public Class FrmUpdate
                 myhttp.AllowAutoRedirect = True
                 myhttp.MaximumAutomaticRedirections = 3
                 myhttp.MaximumResponseHeadersLength = 4
-                Dim get1 As HttpWebResponse = DirectCast(myhttp.GetResponse, HttpWebResponse)
-                Dim lenght As Long = get1.ContentLength
-                Dim s1 As Stream = get1.GetResponseStream
-                If Directory.Exists(Filename.Substring(0, Filename.LastIndexOf("\"))) = False Then
-                    MkDir(Filename.Substring(0, Filename.LastIndexOf("\")))
-                End If
-                Dim s2 As New FileStream(Filename, FileMode.Create)
-                Dim l As Long = 0
-                Dim buffer(1024) As Byte
-                Dim lenght2 As Integer = s1.Read(buffer, 0, buffer.Length)
-                While lenght2 > 0
-                    l = lenght2 + l
-                    s2.Write(buffer, 0, lenght2)
-                    Me.AddItem(n, l, lenght)
-                    lenght2 = s1.Read(buffer, 0, buffer.Length)
-                End While
+                Using get1 As HttpWebResponse = DirectCast(myhttp.GetResponse, HttpWebResponse)
+                    Dim lenght As Long = get1.ContentLength
+                    Dim s1 As Stream = get1.GetResponseStream
+                    If Directory.Exists(Filename.Substring(0, Filename.LastIndexOf("\"))) = False Then
+                        MkDir(Filename.Substring(0, Filename.LastIndexOf("\")))
+                    End If
+                    Using s2 As New FileStream(Filename, FileMode.Create)
+                        Dim l As Long = 0
+                        Dim buffer(1024) As Byte
+                        Dim lenght2 As Integer = s1.Read(buffer, 0, buffer.Length)
+                        While lenght2 > 0
+                            l = lenght2 + l
+                            s2.Write(buffer, 0, lenght2)
+                            Me.AddItem(n, l, lenght)
+                            lenght2 = s1.Read(buffer, 0, buffer.Length)
+                        End While
 
-                s2.Close()
-                s1.Close()
+                        s2.Close()
+                        s1.Close()
+                    End Using
+                End Using
                 Return True
             Catch ex As Exception
 
@@ -255,7 +258,11 @@ Public Class FrmUpdate
                 End While
             End If
             If dofale = False Then
+                MessageBox.Show(Convert.ToString(di.Key) & " 下载失败", "警告", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Try
+                    If File.Exists(DownFliePath & "UpdateList.xml") = True Then
+                        Kill(DownFliePath & "UpdateList.xml")
+                    End If
                     If File.Exists(di.Value.ToString) = True Then
                         Kill(di.Value.ToString)
                     End If

@@ -12,6 +12,8 @@ Public Class UpdateRunTests
     Private ReadOnly app As String = Path.Combine(root, "app")
     Private ReadOnly requests As New List(Of String)
     Private serverList As String
+    Private sendChunked As Boolean
+    Private warnings As Integer
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Directory.Exists(root) Then Directory.Delete(root, True)
@@ -56,7 +58,7 @@ Public Class UpdateRunTests
                             End SyncLock
                             If files.ContainsKey(name) Then
                                 Dim body As Byte() = Text.Encoding.UTF8.GetBytes(files(name))
-                                context.Response.ContentLength64 = body.Length
+                                If sendChunked Then context.Response.SendChunked = True Else context.Response.ContentLength64 = body.Length
                                 context.Response.OutputStream.Write(body, 0, body.Length)
                             Else
                                 context.Response.StatusCode = 404
@@ -72,13 +74,38 @@ Public Class UpdateRunTests
             Dim start As New ProcessStartInfo("mono", "AutoUpdate.exe " & args) With {.WorkingDirectory = app, .UseShellExecute = False}
             start.EnvironmentVariables("MONO_IOMAP") = "all"
             Using p As Process = Process.Start(start)
-                If Not p.WaitForExit(60000) Then
-                    p.Kill()
-                    Assert.True(False, "AutoUpdate.exe did not end within a minute")
-                End If
+                Dim deadline As Date = Date.Now.AddMinutes(1)
+                While Not p.WaitForExit(500)
+                    warnings += AnswerWarnings()
+                    If Date.Now > deadline Then
+                        p.Kill()
+                        Assert.True(False, "AutoUpdate.exe did not end within a minute")
+                    End If
+                End While
             End Using
         End Using
     End Sub
+
+    ''' <summary>Presses OK on each open 警告 box and returns how many there were.</summary>
+    Private Shared Function AnswerWarnings() As Integer
+        Dim count As Integer = 0
+        For Each id As String In Xdotool("search --name .").Split(New Char() {ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+            If Xdotool("getwindowname " & id).Trim() = "警告" Then
+                Xdotool("key --window " & id & " Return")
+                count += 1
+            End If
+        Next
+        Return count
+    End Function
+
+    Private Shared Function Xdotool(ByVal args As String) As String
+        Dim start As New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .StandardOutputEncoding = Text.Encoding.UTF8}
+        Using p As Process = Process.Start(start)
+            Dim output As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return output
+        End Using
+    End Function
 
     ''' <summary>What MainApp wrote to MainApp.log, once it has been started.</summary>
     Private Function MainAppLog() As String
@@ -111,10 +138,14 @@ Public Class UpdateRunTests
         Assert.Empty(Directory.GetFiles(Path.Combine(app, "UpdateFile"), "*", SearchOption.AllDirectories))
         Assert.Equal(serverList, File.ReadAllText(Path.Combine(app, "UpdateList.xml")))
         Assert.Equal("hello", MainAppLog())
+        Assert.Equal(0, warnings)
     End Sub
 
-    <Fact>
-    Public Sub OutdatedAndNewComponentsAreInstalledAndMainAppStarts()
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub OutdatedAndNewComponentsAreInstalledAndMainAppStarts(ByVal withoutLength As Boolean)
+        sendChunked = withoutLength
         RunUpdate("x 1 hello", NewerComponents())
         AssertNewerComponentsInstalled()
     End Sub
@@ -146,6 +177,8 @@ Public Class UpdateRunTests
         Assert.True(requests.FindAll(Function(r) r = "missing.dat").Count > 1)
         Assert.False(File.Exists(Path.Combine(app, "missing.dat")))
         Assert.Equal("MainApp 1.1", File.ReadAllText(Path.Combine(app, "MainApp.dat")))
+        Assert.NotEqual(serverList, File.ReadAllText(Path.Combine(app, "UpdateList.xml")))
+        Assert.True(warnings > 0)
         Assert.Equal("hello", MainAppLog())
     End Sub
 End Class
