@@ -6,10 +6,10 @@ Imports System.Collections.Specialized
 
 Public Class FrmUpdate
 
-    Private DownFliePath As String
+    Private DownFilePath As String
     Private DowntheNodeList As XmlNodeList
     Private LastUpdateTime As String
-    Private m As Integer
+    Private tickCount As Integer
     Private meText As String
     Private SoftName As String
 
@@ -53,7 +53,7 @@ Public Class FrmUpdate
 #Region "初始化信息"
     Private Sub BeginUpdate()
         UpdateFilePath = If(Application.StartupPath.EndsWith("\"), Application.StartupPath.Substring(0, Application.StartupPath.Length - 1), Application.StartupPath) & "\UpdateList.xml"
-        DownFliePath = If(Application.StartupPath.EndsWith("\"), Application.StartupPath.Substring(0, Application.StartupPath.Length - 1), Application.StartupPath) & "\UpdateFile\"
+        DownFilePath = If(Application.StartupPath.EndsWith("\"), Application.StartupPath.Substring(0, Application.StartupPath.Length - 1), Application.StartupPath) & "\UpdateFile\"
         UpdateDownList = New OrderedDictionary
         Updatelist = New Hashtable
         Me.InitializeComponent()
@@ -65,8 +65,8 @@ Public Class FrmUpdate
         Me.button1.Font = New System.Drawing.Font("宋体", 11.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
         Me.button1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(22, Byte), Integer), CType(CType(62, Byte), Integer), CType(CType(74, Byte), Integer))
         Me.button1.Text = "取消"
-        If Directory.Exists(DownFliePath) = False Then
-            MkDir(DownFliePath)
+        If Directory.Exists(DownFilePath) = False Then
+            MkDir(DownFilePath)
         End If
         Me.ReadXml()
         '初始化
@@ -82,17 +82,17 @@ Public Class FrmUpdate
 #End Region
 
 #Region "获取新的列表"
-    Public Delegate Sub AddItemCallback(ByVal Str1 As Integer, ByVal Str2 As String, ByVal Str3 As String)
-    Private Sub AddItem(ByVal Str1 As Integer, ByVal Str2 As String, ByVal Str3 As String)
+    Public Delegate Sub AddItemCallback(ByVal index As Integer, ByVal received As String, ByVal total As String)
+    Private Sub AddItem(ByVal index As Integer, ByVal received As String, ByVal total As String)
         Try
             Application.DoEvents()
             Dim i As Integer
             '调用线程
             If Label1.InvokeRequired Then
                 Dim d As New AddItemCallback(AddressOf AddItem)
-                Me.Invoke(d, New Object() {Str1, Str2, Str3})
+                Me.Invoke(d, New Object() {index, received, total})
             Else
-                If Str1 = 999 Then
+                If index = 999 Then
                     '然后在这里分析Xml，获得更新下来的东西
 
                     For i = 0 To DowntheNodeList.Count - 1
@@ -100,8 +100,8 @@ Public Class FrmUpdate
                         Dim Ver As String = DowntheNodeList.Item(i).Item("Ver").InnerText
                         Dim bytes As String = DowntheNodeList.Item(i).Item("Byte").InnerText
                         Dim Files_with_path As String = Me.Updateserver & Files
-                        Dim local_Files_with_path As String = DownFliePath & Files.Replace("/", "\")
-                        If Me.Updatelist(Files) <> Ver AndAlso IsInsideFolder(DownFliePath, local_Files_with_path) Then
+                        Dim local_Files_with_path As String = DownFilePath & Files.Replace("/", "\")
+                        If Me.Updatelist(Files) <> Ver AndAlso IsInsideFolder(DownFilePath, local_Files_with_path) Then
                             '添加listView
                             Dim LvitemObj As ListViewItem = Lv_List.Items.Add(Files)
                             LvitemObj.SubItems.Add(Ver)
@@ -128,14 +128,14 @@ Public Class FrmUpdate
                     Exit Sub
                 End If
 
-                If Str1 = 888 Then
+                If index = 888 Then
                     Timer1.Enabled = False
                     Exit Sub
                 End If
 
-                If CDbl(Str3) <= 0 Then Exit Sub
-                Lv_List.Items(Str1).SubItems(3).Text = Mid(CDbl(Str2) / CDbl(Str3) * 100, 1, 5) & "%"
-                Me.ProgressBar1.Value = (CDbl(Str2) / CDbl(Str3) * 100)
+                If CDbl(total) <= 0 Then Exit Sub
+                Lv_List.Items(index).SubItems(3).Text = Mid(CDbl(received) / CDbl(total) * 100, 1, 5) & "%"
+                Me.ProgressBar1.Value = (CDbl(received) / CDbl(total) * 100)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "警告", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -215,25 +215,25 @@ Public Class FrmUpdate
                 myhttp.AllowAutoRedirect = True
                 myhttp.MaximumAutomaticRedirections = 3
                 myhttp.MaximumResponseHeadersLength = 4
-                Using get1 As HttpWebResponse = DirectCast(myhttp.GetResponse, HttpWebResponse)
-                    Dim lenght As Long = get1.ContentLength
-                    Dim s1 As Stream = get1.GetResponseStream
+                Using response As HttpWebResponse = DirectCast(myhttp.GetResponse, HttpWebResponse)
+                    Dim length As Long = response.ContentLength
+                    Dim responseStream As Stream = response.GetResponseStream
                     If Directory.Exists(Filename.Substring(0, Filename.LastIndexOf("\"))) = False Then
                         MkDir(Filename.Substring(0, Filename.LastIndexOf("\")))
                     End If
-                    Using s2 As New FileStream(Filename, FileMode.Create)
-                        Dim l As Long = 0
+                    Using fileStream As New FileStream(Filename, FileMode.Create)
+                        Dim received As Long = 0
                         Dim buffer(1024) As Byte
-                        Dim lenght2 As Integer = s1.Read(buffer, 0, buffer.Length)
-                        While lenght2 > 0
-                            l = lenght2 + l
-                            s2.Write(buffer, 0, lenght2)
-                            Me.AddItem(n, l, lenght)
-                            lenght2 = s1.Read(buffer, 0, buffer.Length)
+                        Dim count As Integer = responseStream.Read(buffer, 0, buffer.Length)
+                        While count > 0
+                            received = count + received
+                            fileStream.Write(buffer, 0, count)
+                            Me.AddItem(n, received, length)
+                            count = responseStream.Read(buffer, 0, buffer.Length)
                         End While
 
-                        s2.Close()
-                        s1.Close()
+                        fileStream.Close()
+                        responseStream.Close()
                     End Using
                 End Using
                 Return True
@@ -246,22 +246,22 @@ Public Class FrmUpdate
     Private Sub download()
         Dim de As IDictionaryEnumerator = UpdateDownList.GetEnumerator
         Dim n As Integer = 0
-        Dim dofale As Boolean = True
+        Dim downloaded As Boolean = True
         While de.MoveNext
             Dim di As DictionaryEntry = de.Current
-            dofale = DownFile(Convert.ToString(di.Key), Convert.ToString(di.Value), n)
-            If dofale = False Then
+            downloaded = DownFile(Convert.ToString(di.Key), Convert.ToString(di.Value), n)
+            If downloaded = False Then
                 Dim i As Integer = 0
-                While i < 3 And dofale = False
-                    dofale = DownFile(Convert.ToString(di.Key), Convert.ToString(di.Value), n)
+                While i < 3 And downloaded = False
+                    downloaded = DownFile(Convert.ToString(di.Key), Convert.ToString(di.Value), n)
                     i = i + 1
                 End While
             End If
-            If dofale = False Then
+            If downloaded = False Then
                 MessageBox.Show(Convert.ToString(di.Key) & " 下载失败", "警告", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Try
-                    If File.Exists(DownFliePath & "UpdateList.xml") = True Then
-                        Kill(DownFliePath & "UpdateList.xml")
+                    If File.Exists(DownFilePath & "UpdateList.xml") = True Then
+                        Kill(DownFilePath & "UpdateList.xml")
                     End If
                     If File.Exists(di.Value.ToString) = True Then
                         Kill(di.Value.ToString)
@@ -301,11 +301,11 @@ Public Class FrmUpdate
     End Sub
     Private Sub DownLoadxml()
         Try
-            Dim URLstring As String = DownFliePath & "UpdateList.xml"
-            Me.DownFile(Me.Updateserver & "UpdateList.xml", URLstring, 888)
+            Dim listPath As String = DownFilePath & "UpdateList.xml"
+            Me.DownFile(Me.Updateserver & "UpdateList.xml", listPath, 888)
             Dim xmldoc As New XmlDocument
             xmldoc.XmlResolver = Nothing
-            xmldoc.Load(URLstring)
+            xmldoc.Load(listPath)
             Me.DowntheNodeList = xmldoc.SelectNodes("/AutoUpdater/Files")
             s = s + 1
             If s <= 1 Then
@@ -314,7 +314,7 @@ Public Class FrmUpdate
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub Label4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles linkLabel1.Click
+    Private Sub linkLabel1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles linkLabel1.Click
         Dim xm As New XmlDocument
         xm.XmlResolver = Nothing
         xm.Load(If(Application.StartupPath.EndsWith("\"), Application.StartupPath.Substring(0, Application.StartupPath.Length - 1), Application.StartupPath) & "\source\SELRORIO.dll")
@@ -345,9 +345,9 @@ Public Class FrmUpdate
 #End Region
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        m += 1
-        Me.Label3.Text = "正在获取更新列表,请稍等..." & m
-        If m > 40 Then
+        tickCount += 1
+        Me.Label3.Text = "正在获取更新列表,请稍等..." & tickCount
+        If tickCount > 40 Then
             Me.Label3.Text = "网络出错,或是更新服务器未打开,请稍后再试..."
         End If
     End Sub
