@@ -7,8 +7,7 @@ Public Class CloseButton
         images = New DevExpress.Utils.ImageCollection()
         ' Frames are 29x17, so btn_close must stack three of them, at least 51 px tall.
         images.ImageSize = New Size(29, 17)
-        Dim img As Image = Global.AutoUpdate.Properties.Resources.btn_close
-        images.AddImageStripVertical(img)
+        images.AddImageStripVertical(Global.AutoUpdate.Properties.Resources.btn_close)
 
     End Sub
     Public Sub New()

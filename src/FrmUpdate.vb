@@ -60,10 +60,10 @@ Public Class FrmUpdate
     End Sub
     Private Sub FrmUpdate_Load(ByVal sender As Object, ByVal e As System.EventArgs)
         Me.Button2.Font = New System.Drawing.Font("宋体", 11.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.Button2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(22, Byte), Integer), CType(CType(62, Byte), Integer), CType(CType(74, Byte), Integer))
+        Me.Button2.ForeColor = System.Drawing.Color.FromArgb(22, 62, 74)
         Me.Button2.Text = "开始更新"
         Me.button1.Font = New System.Drawing.Font("宋体", 11.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.button1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(22, Byte), Integer), CType(CType(62, Byte), Integer), CType(CType(74, Byte), Integer))
+        Me.button1.ForeColor = System.Drawing.Color.FromArgb(22, 62, 74)
         Me.button1.Text = "取消"
         If Directory.Exists(DownFilePath) = False Then
             MkDir(DownFilePath)
@@ -177,7 +177,6 @@ Public Class FrmUpdate
         While de.MoveNext
             Dim di As DictionaryEntry = de.Current
             Dim objFileName As String = CStr(di.Key).ToLower
-            Dim currentSoftName As String = SoftName.ToLower
 
             If objFileName.Contains(SoftName.ToLower & ".exe") _
                 OrElse objFileName.Contains(".rsm") _

@@ -7,8 +7,7 @@ Public Class MinimizeButton
         images = New DevExpress.Utils.ImageCollection()
         ' Frames are 28x17, so btn_min must stack three of them, at least 51 px tall.
         images.ImageSize = New Size(28, 17)
-        Dim img As Image = Global.AutoUpdate.Properties.Resources.btn_min
-        images.AddImageStripVertical(img)
+        images.AddImageStripVertical(Global.AutoUpdate.Properties.Resources.btn_min)
 
     End Sub
     Public Sub New()

@@ -17,7 +17,6 @@ Public Class TextPicButton
         Me.BackColor = Color.Transparent
         pic.BackColor = Color.Transparent
         txt.BackColor = Color.Transparent
-        txt.BackColor = Color.Transparent
         txt.Font = New Font("宋体", 9, FontStyle.Bold, GraphicsUnit.Point, CType(134, Byte))
         txt.ForeColor = Color.FromArgb(255, 255, 255)
     End Sub
@@ -25,7 +24,6 @@ Public Class TextPicButton
     Private Sub TextPicButton_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         pic.Width = Me.Width
-        pic.Height = pic.Height
         ' Frames are cut at the control's current size, so this runs at Load, when the size is
         ' final. For 105x33, frames start at y 0, 33 and 66, so the strip must be at least 99 px
         ' tall.
@@ -80,9 +78,7 @@ Public Class TextPicButton
         ' AddImageStripVertical cuts the strip top to bottom into frames of this size; fewer than
         ' three frames breaks the hover and press lookups.
         images.ImageSize = New Size(Me.Width, Me.Height)
-        Dim img As Image = Me.BackgroundImage
-
-        images.AddImageStripVertical(img)
+        images.AddImageStripVertical(Me.BackgroundImage)
         txt.Location = New Point((Me.Width - txt.Width) \ 2, (Me.Height - txt.Height) \ 2)
 
     End Sub
